@@ -163,7 +163,7 @@ Public Class Form1
 
 
         ' Directory.GetFiles throws if PartialSRTMs does not exist yet.
-        Dim sFiles() = Directory.GetFiles(Path.GetDirectoryName(sXYZ) + "\PartialSRTMs", "*.xyz")
+        Dim sFiles() = Directory.GetFiles(Path.GetDirectoryName(sXYZ) + "\PartialSRTMs", "*.XYZ")
         oForm = New frmBuildDTMimage
         oForm.Show()
         For Each sFile In sFiles
@@ -387,9 +387,8 @@ Public Class Form1
         Dim sMeshesFolder As String
         Dim sXYZ As String
         sXYZ = GetCourseDataFileName("_SRTM.XYZ")
-        ' "SRTM_meshes" and the "SRTM_Meshes" counted in RefreshUI name the same folder, because
-        ' Windows paths ignore case.
-        sMeshesFolder = Path.GetDirectoryName(sSettingsFile) + "\SRTM_meshes"
+        ' The same folder that RefreshUI counts.
+        sMeshesFolder = Path.GetDirectoryName(sSettingsFile) + "\SRTM_Meshes"
         Dim sFiles() = Directory.GetFiles(Path.GetDirectoryName(sXYZ) + "\PartialSRTMs", "*.obj")
 
         ' Old meshes are deleted first so that the mesh count in RefreshUI reflects only this run.

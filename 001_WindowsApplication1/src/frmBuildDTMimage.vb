@@ -270,7 +270,7 @@ Public Class frmBuildDTMimage
                 ix = ix + 1
                 iy = 0
             End If
-            If ix < iSizeX And iy < iSizeY Then
+            If ix <= iSizeX And iy <= iSizeY Then
                 sHgtMatrix(ix, iy) = CSng(z)
             End If
 

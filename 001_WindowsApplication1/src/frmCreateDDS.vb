@@ -24,7 +24,7 @@ Public Class frmCreateDDS
 
         sCourseGrainImageFile = sOutputFolder & "\CourseGrain.dds"
 
-        sAerialImageFile = _sCourseRootPath & "\RAWDATA\Aerial\" & _sCourseName & ".jpg"
+        sAerialImageFile = _sCourseRootPath & "\RAWDATA\Aerial\" & _sCourseName & ".JPG"
         If Not IO.File.Exists(sAerialImageFile) Then
             MessageBox.Show("Not Found" & sAerialImageFile)
             Exit Sub
@@ -105,7 +105,7 @@ Public Class frmCreateDDS
         sOutputFolder = _sCourseRootPath & "\data\SRTM_Tiles"
         System.IO.Directory.CreateDirectory(sOutputFolder)
 
-        sSRTMAerialImageFile = _sCourseRootPath & "\RAWDATA\Aerial\" & _sCourseName & "_SRTM.jpg"
+        sSRTMAerialImageFile = _sCourseRootPath & "\RAWDATA\Aerial\" & _sCourseName & "_SRTM.JPG"
         If Not IO.File.Exists(sSRTMAerialImageFile) Then
             MessageBox.Show("Not Found" & sSRTMAerialImageFile)
             Exit Sub
