@@ -14,11 +14,7 @@ Public Class CourseBuilderTests
 
     Public Sub New()
         Unigine.Image.LoadNativeLibrary()
-        Dim sRepo As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until File.Exists(Path.Combine(sRepo, "Tools.slnx"))
-            sRepo = Path.GetDirectoryName(sRepo.TrimEnd("/"c))
-        Loop
-        Process.Start("cp", "-r """ & Path.Combine(sRepo, "stubs", "data") & """ """ & _sData & """").WaitForExit()
+        Process.Start("cp", "-r """ & RepoPath("stubs", "data") & """ """ & _sData & """").WaitForExit()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -18,6 +18,17 @@ Public Module Ui
         mono_runtime_set_main_args(argv.Count, argv.ToArray)
     End Sub
 
+    ''' <summary>
+    ''' A path in this repository, found from the test's folder.
+    ''' </summary>
+    Public Function RepoPath(ByVal ParamArray parts() As String) As String
+        Dim sRepo As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until IO.File.Exists(IO.Path.Combine(sRepo, "Tools.slnx"))
+            sRepo = IO.Path.GetDirectoryName(sRepo.TrimEnd("/"c))
+        Loop
+        Return IO.Path.Combine({sRepo}.Concat(parts).ToArray)
+    End Function
+
     Public Sub ClickLink(ByVal lnk As LinkLabel)
         Raise(lnk, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(lnk.Links(0)))
     End Sub
