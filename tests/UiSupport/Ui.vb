@@ -77,7 +77,7 @@ Public Class DialogAnswerer
 
     Private Sub _timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If Not oForm.Visible OrElse Not oForm.Modal Then Continue For
+            If Not oForm.Visible OrElse Not oForm.Modal OrElse oForm.DialogResult <> DialogResult.None Then Continue For
             Dim textField = oForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Dim txtInput = oForm.Controls.OfType(Of TextBox).FirstOrDefault
             If textField IsNot Nothing Then
