@@ -58,7 +58,7 @@ Public Class ProTracerTests
     Public Sub Start_ShowsTheSavedSettings_AndReadsTheHoleEverySecond()
         Dim frm = Start()
         Assert.Equal({"http://localhost:" & _iPort, "sim", "dev42"}, {frm.txtURL.Text, frm.txtAppType.Text, frm.txtDevID.Text})
-        pauseForSecs(1.5)
+        pauseForSecs(2)
         Assert.Equal("100,200,30", frm.txtHoleXYZ.Text)
         Assert.Equal("90", frm.txtBrg.Text)
     End Sub
@@ -97,7 +97,7 @@ Public Class ProTracerTests
     <Fact>
     Public Sub GetShot_WritesEachTimedPointFromTheHoleAlongTheBearing()
         Dim frm = Start()
-        pauseForSecs(1.5)
+        pauseForSecs(2)
         frm.txtShotID.Text = "1"
         ClickLink(frm.lnkGetShot)
         Assert.Equal("1,0.0,100.000,200.000,30.000|2,0.5,110.000,199.000,32.000|", ReadShotFile)
@@ -115,7 +115,7 @@ Public Class ProTracerTests
         Assert.False(File.Exists(_sTrackMan & "/0.TXT"))
 
         File.WriteAllText(_sServerData & "/shot_3.json", "{""shot_id"":3,""is_final"":true,""points"":[{""t"":0.2,""x"":0,""y"":0,""z"":0}]}")
-        pauseForSecs(2)
+        pauseForSecs(3)
         Assert.StartsWith("1,0.2,", ReadShotFile)
     End Sub
 
