@@ -647,7 +647,7 @@ namespace Editor_x64 {
                 string[] nodes = _sPuttDef.Split('|');
                 // At least 26 points are needed. The aim direction is taken from the ball towards
                 // point 25, not towards the putt's end.
-                if (nodes.Length > 25) {
+                if (nodes.Length > 26) {
                     string[] startNode = nodes[0].Split(',');
                     string[] directionNode = nodes[25].Split(',');
                     string[] endNode = nodes[nodes.Length - 2].Split(',');

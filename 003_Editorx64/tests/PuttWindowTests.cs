@@ -178,6 +178,15 @@ namespace Editorx64.Tests {
             Assert.Equal("Hide both Aim Point and Line", Control<LinkLabel>("lnkAnnomateBoth").Text);
             Scroll("trackBarAimPointDist", 100);
             Assert.Equal(new[] { "16 8.927,0.000", "17 0.0,0.0,10|8.927,0.000" }, Events());
+
+            // A putt of 25 points keeps the previous aim point.
+            WritePutt("Hole 1", "putt25", _puttLines.Take(25));
+            ComboBox cboPutt = Control<ComboBox>("cboPutt");
+            Ui.Raise(cboPutt, "OnDropDown");
+            cboPutt.SelectedIndex = cboPutt.Items.IndexOf("putt25");
+            Events();
+            ClickLink("lnkAnnomateBoth");
+            Assert.Equal(new[] { "17 0.0,0.0,10|8.927,0.000", "16 8.927,0.000" }, Events());
         }
 
         [Fact]
