@@ -21,10 +21,11 @@ Public Class Image
     ''' On Linux, Magick.NET's native library carries its own GLib object system, which clashes
     ''' with the one that Windows Forms' drawing library has loaded, unless the library binds its
     ''' own symbols first (RTLD_NOW | RTLD_DEEPBIND). Loaded so once, Magick.NET then finds it
-    ''' loaded. A process that shows windows calls it before any other use of Magick.NET.
+    ''' loaded. A process that shows windows calls it before any other use of Magick.NET. The file
+    ''' is the one for this machine's architecture (x64 or arm64).
     ''' </summary>
     Public Shared Sub LoadNativeLibrary()
-        Dim sLibrary As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(MagickImage).Assembly.Location), "libMagick.Native-Q8-x64.dll.so")
+        Dim sLibrary As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(MagickImage).Assembly.Location), "libMagick.Native-Q8-" & Runtime.InteropServices.RuntimeInformation.ProcessArchitecture.ToString.ToLowerInvariant & ".dll.so")
         If IO.File.Exists(sLibrary) Then dlopen(sLibrary, 2 Or 8)
     End Sub
 
