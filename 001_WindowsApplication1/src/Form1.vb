@@ -132,6 +132,9 @@ Public Class Form1
         Dim sTIF As String = Path.ChangeExtension(sXYZ, "TIF")
         Dim sTerrainPSD As String
         sTerrainPSD = Path.ChangeExtension(sXYZ, "PSD")
+        ' Magick.NET's native library takes paths with this machine's separator.
+        sTIF = sTIF.Replace("\"c, Path.DirectorySeparatorChar)
+        sTerrainPSD = sTerrainPSD.Replace("\"c, Path.DirectorySeparatorChar)
 
         ' Reads the TIF that GenerateTerrainTIF wrote beside the XYZ file and writes a PSD with
         ' the same base name. Magick.NET picks the output format from the extension, and the

@@ -488,8 +488,12 @@ Public Class frmBuildDTMimage
 
         WriteasTIF(sTIF, iTerResX, iTerResY)
         ' A Bitmap built from a file keeps that file locked while the image exists.
-        picPreview.Image = New System.Drawing.Bitmap(sTIF)
-        picPreview.Visible = True
+        Try
+            picPreview.Image = New System.Drawing.Bitmap(sTIF)
+            picPreview.Visible = True
+        Catch ex As ArgumentException
+            ' libgdiplus cannot decode a 32-bit float TIFF: the job goes on without the preview.
+        End Try
         pelritoUtils.pauseForSecs(1)
         Return True
     End Function

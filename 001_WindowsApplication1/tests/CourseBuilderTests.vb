@@ -152,8 +152,7 @@ Public Class CourseBuilderTests
         Dim frm = Start("Green")
         SetSetting("XYZRES", "", CourseFile("data/CourseSettings.TXT"))
         frm.cboResolution.Text = "257x257"
-        ' Under Mono the preview (a Bitmap of a float TIFF) throws once the TIF is written.
-        Assert.Throws(Of ArgumentException)(Sub() ClickLink(frm.lnkBuildPSD))
+        ClickLink(frm.lnkBuildPSD)
 
         Dim sSettings As String = CourseFile("data/CourseSettings.TXT")
         Assert.Equal("257x257", pelritoUtils.GetSetting("XYZRES", sSettings))
@@ -168,7 +167,7 @@ Public Class CourseBuilderTests
             Assert.Equal(512 / 768, reader.ReadSingle, 5)
         End Using
 
-        CallPrivate(frm, "ConvertImage", CourseFile("RAWDATA/Elevation/Green.XYZ"))
+        Assert.Equal(ChrW(&HF0FC), frm.chkPSDlocated.Text)
         Using psd As New MagickImage(CourseFile("RAWDATA/Elevation/Green.PSD"))
             Assert.Equal(257UI, psd.Width)
         End Using
