@@ -82,14 +82,14 @@ namespace Editorx64.Tests {
         }
 
         /// <summary>
-        /// Hole 1 chosen, its putt list dropped down and putt1 chosen, as a person does it.
+        /// Hole 1 chosen, its putt list dropped down and the putt chosen, as a person does it.
         /// </summary>
-        private void ChoosePutt() {
+        private void ChoosePutt(string sPutt = "putt1") {
             ComboBox cboHole = Control<ComboBox>("cboHole");
             cboHole.SelectedIndex = cboHole.Items.IndexOf("Hole 1");
             ComboBox cboPutt = Control<ComboBox>("cboPutt");
             Ui.Raise(cboPutt, "OnDropDown");
-            cboPutt.SelectedIndex = cboPutt.Items.IndexOf("putt1");
+            cboPutt.SelectedIndex = cboPutt.Items.IndexOf(sPutt);
         }
 
         private void Scroll(string sTrackBar, int iValue) {
@@ -181,9 +181,7 @@ namespace Editorx64.Tests {
 
             // A putt of 25 points keeps the previous aim point.
             WritePutt("Hole 1", "putt25", _puttLines.Take(25));
-            ComboBox cboPutt = Control<ComboBox>("cboPutt");
-            Ui.Raise(cboPutt, "OnDropDown");
-            cboPutt.SelectedIndex = cboPutt.Items.IndexOf("putt25");
+            ChoosePutt("putt25");
             Events();
             ClickLink("lnkAnnomateBoth");
             Assert.Equal(new[] { "17 0.0,0.0,10|8.927,0.000", "16 8.927,0.000" }, Events());
