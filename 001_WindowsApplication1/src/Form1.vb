@@ -139,8 +139,9 @@ Public Class Form1
         ' Reads the TIF that GenerateTerrainTIF wrote beside the XYZ file and writes a PSD with
         ' the same base name. Magick.NET picks the output format from the extension, and the
         ' result is the PSD that RefreshUI checks and CreateTerrainModel reads.
-        Dim image As MagickImage = New MagickImage(sTIF)
-        image.Write(sTerrainPSD)
+        Using image As MagickImage = New MagickImage(sTIF)
+            image.Write(sTerrainPSD)
+        End Using
     End Sub
 
     Private Sub CreateDTMImage(ByVal sXYZ As String, ByVal iTerResX As Integer, ByVal iTerResY As Integer, ByVal bIsSRTM As Boolean)
@@ -215,11 +216,16 @@ Public Class Form1
     End Sub
 
     Private Sub lnkBuildPSD_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkBuildPSD.LinkClicked
+        ' The combo is editable: text that is not two numbers separated by "x" is neither saved
+        ' nor built.
+        If Not Regex.IsMatch(cboResolution.Text, "^\d{1,9}x\d{1,9}$") Then
+            MessageBox.Show("Resolution Not Valid:" & cboResolution.Text)
+            Exit Sub
+        End If
         ' The resolution is saved before building so that RefreshUI shows the same choice on the
         ' next refresh.
         pelritoUtils.SetSetting("XYZRES", cboResolution.Text, GetCourseDataFileName("CourseSettings.TXT"))
-        ' The combo text is split at "x", so "2049x4097" gives iX = 2049 and iY = 4097. The combo
-        ' is editable, and text without two numeric parts makes CInt throw.
+        ' The combo text is split at "x", so "2049x4097" gives iX = 2049 and iY = 4097.
         Dim iX As Integer = CInt(pelritoUtils.getCSVFieldN(0, cboResolution.Text, "x"))
         Dim iY As Integer = CInt(pelritoUtils.getCSVFieldN(1, cboResolution.Text, "x"))
         CreateDTMImage(GetCourseDataFileName("XYZ"), iX, iY, False)
@@ -325,7 +331,7 @@ Public Class Form1
         End If
         Dim sCommand As String
 
-        sCommand = Chr(34) + sInputPSD + Chr(34) + " -o " + Chr(34) + sOutputMESH + Chr(34) + " -s " + CStr(dResolution) + " -h " + dLevelRangeZ.ToString("0.000") + " -d " + CStr(iDetail) + " -t 0.1"
+        sCommand = Chr(34) + sInputPSD + Chr(34) + " -o " + Chr(34) + sOutputMESH + Chr(34) + " -s " + dResolution.ToString(CultureInfo.InvariantCulture) + " -h " + dLevelRangeZ.ToString("0.000", CultureInfo.InvariantCulture) + " -d " + CStr(iDetail) + " -t 0.1"
 
         MessageBox.Show(sTerrainEXE + " " + sCommand)
         ' The output folder is created before the converter starts, because the converter writes
@@ -355,7 +361,7 @@ Public Class Form1
         dResolution = 62.4
         Dim sCommand As String
 
-        sCommand = Chr(34) + sPartialPSD + Chr(34) + " -o " + Chr(34) + sOutputMESH + Chr(34) + " -s " + CStr(dResolution) + " -h " + dLevelRangeZ.ToString("0.000") + " -d " + CStr(iDetail) + " -t 0.1"
+        sCommand = Chr(34) + sPartialPSD + Chr(34) + " -o " + Chr(34) + sOutputMESH + Chr(34) + " -s " + dResolution.ToString(CultureInfo.InvariantCulture) + " -h " + dLevelRangeZ.ToString("0.000", CultureInfo.InvariantCulture) + " -d " + CStr(iDetail) + " -t 0.1"
 
         MessageBox.Show(sTerrainEXE + " " + sCommand)
         Directory.CreateDirectory(Path.GetDirectoryName(GetCourseDataFileName("TER")))
@@ -510,12 +516,12 @@ Public Class Form1
         ' Spaces become underscores, so "Pine Valley" creates the folder Pine_Valley.
         sCourseName = sCourseName.Replace(" ", "_")
         CopyCompleteStructure(_sDataFolder + "\TEMPLATEWORLD", _sDataFolder + "\" + sCourseName, sCourseName)
+        MessageBox.Show("Course Created")
 
     End Sub
     Private Sub cboCourse_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboCourse.SelectedIndexChanged
         If cboCourse.Text.StartsWith("<Create") Then
             CreateNewCourse()
-            MessageBox.Show("Course Created")
             LoadCourseCombo()
 
         End If

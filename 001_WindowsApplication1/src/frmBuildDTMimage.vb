@@ -34,6 +34,8 @@ Public Class frmBuildDTMimage
 
         Dim fZrange As Double
         fZrange = dMaxZ - dMinZ
+        ' Flat data has no range, and every height is then written as 0.
+        If fZrange = 0 Then fZrange = 1
         Dim fCount As Integer
         fCount = iSizeX * iSizeY
 
@@ -67,8 +69,7 @@ Public Class frmBuildDTMimage
                 Dim z As Single
                 z = sHgtMatrix(ix, iy)
                 ' Heights are normalised to 0..1 over the loaded range: minZ 100, maxZ 300 and z
-                ' 250 give 0.75. If all heights are equal, fZrange is 0, and the 0/0 result is
-                ' NaN, which passes both clamps.
+                ' 250 give 0.75.
                 z = CSng(((z) - dMinZ) / fZrange)
                 If z < 0 Then z = 0
                 If z > 1 Then z = 1
@@ -117,7 +118,7 @@ Public Class frmBuildDTMimage
                 z = CSng(sHgtMatrix(ix, iy) - fY)
                 fNoX = ix * iCellWidth
                 fNoY = iRows * iCellWidth
-                sLine = "v  " & fNoX.ToString("0.000") & " " & fNoY.ToString("0.000") & " " & z.ToString("0.000")
+                sLine = "v  " & fNoX.ToString("0.000", CultureInfo.InvariantCulture) & " " & fNoY.ToString("0.000", CultureInfo.InvariantCulture) & " " & z.ToString("0.000", CultureInfo.InvariantCulture)
                 sVertices = sVertices & sLine & System.Environment.NewLine
                 iVertices = iVertices + 1
             Next
@@ -135,7 +136,7 @@ Public Class frmBuildDTMimage
                 ' This uses iy rather than iRows, so with iFlipY set the texture v runs opposite
                 ' to the vertex rows.
                 fNoY = iy * (1 / (iSize - 1))
-                sLine = "vt " & fNoX.ToString("0.000") & " " & fNoY.ToString("0.000") & " " & "0.000"
+                sLine = "vt " & fNoX.ToString("0.000", CultureInfo.InvariantCulture) & " " & fNoY.ToString("0.000", CultureInfo.InvariantCulture) & " " & "0.000"
                 sTextures = sTextures & sLine & System.Environment.NewLine
                 iTexCoords = iTexCoords + 1
             Next
@@ -206,16 +207,16 @@ Public Class frmBuildDTMimage
 
     ''' <summary>
     ''' Origin holds the minimum and Extent holds the maximum coordinate, not a width. Values are
-    ''' written to three decimals.
+    ''' written to three decimals with a "." decimal point, as pelritoUtils.ToDouble reads them.
     ''' </summary>
     Private Sub WriteExtentsSummary(ByVal sSummary As String, ByVal iCellsX As Integer, ByVal iCellsY As Integer, ByVal sSuffix As String)
 
-        pelritoUtils.SetSetting("OriginX" & sSuffix, dMinX.ToString("0.000"), sSummary)
-        pelritoUtils.SetSetting("OriginY" & sSuffix, dMinY.ToString("0.000"), sSummary)
-        pelritoUtils.SetSetting("OriginZ" & sSuffix, dMinZ.ToString("0.000"), sSummary)
-        pelritoUtils.SetSetting("ExtentX" & sSuffix, dMaxX.ToString("0.000"), sSummary)
-        pelritoUtils.SetSetting("ExtentY" & sSuffix, dMaxY.ToString("0.000"), sSummary)
-        pelritoUtils.SetSetting("ExtentZ" & sSuffix, dMaxZ.ToString("0.000"), sSummary)
+        pelritoUtils.SetSetting("OriginX" & sSuffix, dMinX.ToString("0.000", CultureInfo.InvariantCulture), sSummary)
+        pelritoUtils.SetSetting("OriginY" & sSuffix, dMinY.ToString("0.000", CultureInfo.InvariantCulture), sSummary)
+        pelritoUtils.SetSetting("OriginZ" & sSuffix, dMinZ.ToString("0.000", CultureInfo.InvariantCulture), sSummary)
+        pelritoUtils.SetSetting("ExtentX" & sSuffix, dMaxX.ToString("0.000", CultureInfo.InvariantCulture), sSummary)
+        pelritoUtils.SetSetting("ExtentY" & sSuffix, dMaxY.ToString("0.000", CultureInfo.InvariantCulture), sSummary)
+        pelritoUtils.SetSetting("ExtentZ" & sSuffix, dMaxZ.ToString("0.000", CultureInfo.InvariantCulture), sSummary)
         pelritoUtils.SetSetting("CellsX" & sSuffix, iCellsX.ToString, sSummary)
         pelritoUtils.SetSetting("CellsY" & sSuffix, iCellsY.ToString, sSummary)
 
@@ -240,7 +241,8 @@ Public Class frmBuildDTMimage
         ReDim sHgtMatrix(iSizeX, iSizeY)
 
         Dim x As Double, y As Double, z As Double
-        Dim sNewX As Double = 0
+        ' NaN equals no x, so the first line always starts column 0, even at x 0.
+        Dim sNewX As Double = Double.NaN
         ix = -1
         iy = -1
         Me.dMaxZ = -9999
@@ -384,7 +386,7 @@ Public Class frmBuildDTMimage
 
         System.Windows.Forms.MessageBox.Show("start")
         Dim iOffset As Integer = 0
-        Dim sNewX As Double = 0
+        Dim sNewX As Double = Double.NaN
         Dim ix As Integer = -1
         Dim iy As Integer = -1
 
@@ -487,9 +489,12 @@ Public Class frmBuildDTMimage
         End If
 
         WriteasTIF(sTIF, iTerResX, iTerResY)
-        ' A Bitmap built from a file keeps that file locked while the image exists.
+        ' A Bitmap built from a file keeps that file locked while the image exists, so the preview
+        ' is a copy and the next build can copy the template over the TIF.
         Try
-            picPreview.Image = New System.Drawing.Bitmap(sTIF)
+            Using bmpTIF As New System.Drawing.Bitmap(sTIF)
+                picPreview.Image = New System.Drawing.Bitmap(bmpTIF)
+            End Using
             picPreview.Visible = True
         Catch ex As ArgumentException
             ' libgdiplus cannot decode a 32-bit float TIFF: the job goes on without the preview.

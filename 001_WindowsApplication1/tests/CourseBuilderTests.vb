@@ -54,17 +54,30 @@ Public Class CourseBuilderTests
     End Function
 
     ''' <summary>
-    ''' Points grouped by x, as a DTM export writes them; x and y step by dStep.
+    ''' Points grouped by x, as a DTM export writes them; x and y step by dStep, x from dX0.
     ''' </summary>
-    Private Sub WriteGrid(ByVal sFile As String, ByVal iCount As Integer, ByVal dStep As Double, ByVal height As Func(Of Integer, Integer, Double))
+    Private Sub WriteGrid(ByVal sFile As String, ByVal iCount As Integer, ByVal dStep As Double, ByVal height As Func(Of Integer, Integer, Double), Optional ByVal dX0 As Double = 5000)
         Dim sb As New Text.StringBuilder
         For ix As Integer = 0 To iCount - 1
             For iy As Integer = 0 To iCount - 1
-                sb.AppendLine(FormattableString.Invariant($"{5000 + ix * dStep},{7000 + iy * dStep},{height(ix, iy)}"))
+                sb.AppendLine(FormattableString.Invariant($"{dX0 + ix * dStep},{7000 + iy * dStep},{height(ix, iy)}"))
             Next
         Next
         Directory.CreateDirectory(Path.GetDirectoryName(sFile))
         File.WriteAllText(sFile, sb.ToString)
+    End Sub
+
+    ''' <summary>
+    ''' A step taken as a person whose numbers have a decimal comma would take it.
+    ''' </summary>
+    Private Sub WithDecimalComma(ByVal action As Action)
+        Dim previous As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            action()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = previous
+        End Try
     End Sub
 
     ''' <summary>
@@ -174,7 +187,21 @@ Public Class CourseBuilderTests
     End Sub
 
     <Fact>
-    Public Sub GenerateTerrainImage_WithoutTheTemplate_SaysSoAndWritesNothing()
+    Public Sub GenerateTerrainImage_OfFlatDataFromXZero_WritesEveryHeightAsZero()
+        MakeCourse("Green")
+        WriteGrid(CourseFile("RAWDATA/Elevation/Green.XYZ"), 257, 2, Function(ix, iy) 50.25, 0)
+        Dim frm = Start("Green")
+        frm.cboResolution.Text = "257x257"
+        ClickLink(frm.lnkBuildPSD)
+        Assert.Equal({"0.000", "50.250", "50.250"}, {"OriginX", "OriginZ", "ExtentZ"}.Select(Function(k) pelritoUtils.GetSetting(k, CourseFile("data/CourseSettings.TXT"))))
+        Using reader As New BinaryReader(File.OpenRead(CourseFile("RAWDATA/Elevation/Green.TIF")))
+            reader.BaseStream.Position = 22668
+            Assert.All(Enumerable.Range(0, 257 * 257).Select(Function(i) reader.ReadSingle).ToList, Sub(z) Assert.Equal(0.0F, z))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GenerateTerrainImage_WithoutTheTemplate_OrOfTextThatIsNoResolution_SaysSoAndWritesNothing()
         MakeCourse("Green")
         WriteGrid(CourseFile("RAWDATA/Elevation/Green.XYZ"), 3, 2, Function(ix, iy) 100)
         Dim frm = Start("Green")
@@ -182,6 +209,11 @@ Public Class CourseBuilderTests
         ClickLink(frm.lnkBuildPSD)
         Assert.Equal("Template Not Found:" & _sData & "\Green\Resources\ElevationTemplate513.TIF", Dialogs.Messages.Single)
         Assert.False(File.Exists(CourseFile("RAWDATA/Elevation/Green.TIF")))
+
+        frm.cboResolution.Text = "abc"
+        ClickLink(frm.lnkBuildPSD)
+        Assert.Equal("Resolution Not Valid:abc", Dialogs.Messages.Last)
+        Assert.Equal("513x513", pelritoUtils.GetSetting("XYZRES", CourseFile("data/CourseSettings.TXT")))
     End Sub
 
     <Fact>
@@ -195,6 +227,10 @@ Public Class CourseBuilderTests
         Dim sArgs As String = File.ReadAllText(CourseFile("data/Green.TER"))
         Assert.Equal(_sData & "\Green\RAWDATA\Elevation\Green.PSD -o " & _sData & "\Green\data\Green.TER -s 0.5 -h 100.500 -d 100 -t 0.1", sArgs.Trim)
         Assert.Equal(ChrW(&HF0FC), frm.lblTERlocated.Text)
+
+        ' The tool reads its numbers with a decimal point, whatever the person's own numbers use.
+        WithDecimalComma(Sub() ClickLink(frm.lnkGenTerrainModel))
+        Assert.Equal(sArgs, File.ReadAllText(CourseFile("data/Green.TER")))
     End Sub
 
     Private Sub WriteSRTM()
@@ -225,7 +261,8 @@ Public Class CourseBuilderTests
         Dim frm = Start("Green")
         SetSetting("ORIGINZ", "20", CourseFile("data/CourseSettings.TXT"))
         ClickLink(frm.lnkCarveSRTM)
-        ClickLink(frm.lnkBuildSRTMPSD)
+        ' The meshes and settings take a decimal point, whatever the person's own numbers use.
+        WithDecimalComma(Sub() ClickLink(frm.lnkBuildSRTMPSD))
         Dim sPartials As String = CourseFile("RAWDATA/Elevation/PartialSRTMs")
         Assert.Equal("25", frm.lblSRTMObjCount.Text)
         Dim obj = File.ReadAllLines(sPartials & "/SRTM2x2.obj")
