@@ -286,7 +286,8 @@ Public Class Form1
         lblPolling.Visible = Not lblPolling.Visible
 
         PollForNewShot()
-        If txtShotID.Text <> _sLastShotID Then
+        ' A poll with no final shot leaves the box empty and the last shot as it was.
+        If txtShotID.Text <> "" And txtShotID.Text <> _sLastShotID Then
             lblIncoming.Visible = True 'here to actually request the latest shot_id to build the timer file 
             RequestShot(txtShotID.Text)
             ' This is recorded even when the shot request returned nothing, so the timer does not

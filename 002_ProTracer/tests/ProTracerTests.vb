@@ -114,6 +114,14 @@ Public Class ProTracerTests
         pauseForSecs(2)
         Assert.False(File.Exists(_sTrackMan & "/0.TXT"))
 
+        ' Polls with no final shot, then shot 1 final again: it is not fetched again.
+        Dim sShot1 As String = File.ReadAllText(_sServerData & "/shot_1.json")
+        File.WriteAllText(_sServerData & "/shot_1.json", "{""shot_id"":1,""is_final"":false}")
+        pauseForSecs(2)
+        File.WriteAllText(_sServerData & "/shot_1.json", sShot1)
+        pauseForSecs(2)
+        Assert.False(File.Exists(_sTrackMan & "/0.TXT"))
+
         File.WriteAllText(_sServerData & "/shot_3.json", "{""shot_id"":3,""is_final"":true,""points"":[{""t"":0.2,""x"":0,""y"":0,""z"":0}]}")
         pauseForSecs(3)
         Assert.StartsWith("1,0.2,", ReadShotFile)
