@@ -72,11 +72,13 @@ namespace Editor_x64 {
 
         /// <summary>
         /// Each subfolder of the putt folder is one hole, listed by its folder name. Selecting
-        /// index 0 raises cboHole_SelectedIndexChanged, which clears the stored end node.
+        /// index 0 raises cboHole_SelectedIndexChanged, which clears the stored end node. A putt
+        /// folder that is not there lists no holes.
         /// </summary>
         private void LoadHoles() {
             cboHole.Items.Clear();
             string sFolder = lblPuttFolder.Text;
+            if (!Directory.Exists(sFolder)) return;
             string[] holeDirs = Directory.GetDirectories(sFolder);
             foreach (string sDir in holeDirs) {
                 cboHole.Items.Add(Path.GetFileNameWithoutExtension(sDir));

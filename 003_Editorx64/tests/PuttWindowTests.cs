@@ -263,7 +263,7 @@ namespace Editorx64.Tests {
         }
 
         [Fact]
-        public void PuttFolder_IsAskedForSavedAndListed_AndEmptyGoesBackToTheDefault() {
+        public void PuttFolder_IsAskedForSavedAndListed_AMissingOneListsNoHoles_AndEmptyGoesBackToTheDefault() {
             Open();
             WritePutt("Hole 2/Practice", "p", _puttLines);
             _dialogs.Answers.Enqueue(PuttsFolder + "/Hole 2");
@@ -271,6 +271,15 @@ namespace Editorx64.Tests {
             Assert.Equal(PuttsFolder + "/Hole 2", pelritoUtils.GetSetting("PUTTFOLDER", Settings));
             Assert.Equal(new[] { "Practice" }, Control<ComboBox>("cboHole").Items.Cast<string>());
             Assert.Equal(new[] { "p" }, Control<ComboBox>("cboPutt").Items.Cast<string>());
+
+            _dialogs.Answers.Enqueue(PuttsFolder + "/Hole 9");
+            Ui.Raise(Control<Label>("lblPuttFolder"), "OnClick");
+            Assert.Empty(Control<ComboBox>("cboHole").Items);
+            Assert.Empty(Control<ComboBox>("cboPutt").Items);
+            _window.Dispose();
+            Open();
+            Assert.Equal(PuttsFolder + "/Hole 9", Control<Label>("lblPuttFolder").Text);
+            Assert.Empty(Control<ComboBox>("cboHole").Items);
 
             _dialogs.Answers.Enqueue("");
             Ui.Raise(Control<Label>("lblPuttFolder"), "OnClick");
