@@ -68,19 +68,6 @@ Public Class CourseBuilderTests
     End Sub
 
     ''' <summary>
-    ''' A step taken as a person whose numbers have a decimal comma would take it.
-    ''' </summary>
-    Private Sub WithDecimalComma(ByVal action As Action)
-        Dim previous As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        Try
-            action()
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = previous
-        End Try
-    End Sub
-
-    ''' <summary>
     ''' Top half red, bottom half blue.
     ''' </summary>
     Private Sub WriteAerial(ByVal sFile As String)

@@ -46,6 +46,19 @@ Public Module Ui
     End Sub
 
     ''' <summary>
+    ''' A step taken as a person whose numbers have a decimal comma would take it.
+    ''' </summary>
+    Public Sub WithDecimalComma(ByVal action As Action)
+        Dim previous As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            action()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = previous
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A private member of a window, such as a control or a handler, by name.
     ''' </summary>
     Public Function Member(ByVal target As Object, ByVal sName As String) As Object
