@@ -245,12 +245,12 @@ Public Class Form1
             ' height column.
             dZ = ptHole.Z + dYToTee  'compensate for ball height above hole height
 
-            ' Each point becomes "n,t,X,Y,Z|" with three decimals, all on one line. The file is
-            ' written once, after the loop.
+            ' Each point becomes "n,t,X,Y,Z|" with three decimals and a decimal point, all on one
+            ' line. The file is written once, after the loop.
             sLine = nNdx.ToString & "," & sTime & "," '#,t,x,y,z & bar delimited
-            sLine = sLine & dBrg.ToString("0.000") & "," '#,t,x,y,z & bar delimited
-            sLine = sLine & dDist.ToString("0.000") & "," '#,t,x,y,z & bar delimited
-            sLine = sLine & dZ.ToString("0.000") & "|" '#,t,x,y,z & bar delimited
+            sLine = sLine & dBrg.ToString("0.000", CultureInfo.InvariantCulture) & "," '#,t,x,y,z & bar delimited
+            sLine = sLine & dDist.ToString("0.000", CultureInfo.InvariantCulture) & "," '#,t,x,y,z & bar delimited
+            sLine = sLine & dZ.ToString("0.000", CultureInfo.InvariantCulture) & "|" '#,t,x,y,z & bar delimited
 
             sResults = sResults & sLine
 

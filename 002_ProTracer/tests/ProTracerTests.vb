@@ -100,7 +100,13 @@ Public Class ProTracerTests
         pauseForSecs(2)
         frm.txtShotID.Text = "1"
         ClickLink(frm.lnkGetShot)
-        Assert.Equal("1,0.0,100.000,200.000,30.000|2,0.5,110.000,199.000,32.000|", ReadShotFile)
+        Dim sShot As String = "1,0.0,100.000,200.000,30.000|2,0.5,110.000,199.000,32.000|"
+        Assert.Equal(sShot, ReadShotFile)
+
+        ' The simulator reads a decimal point, whatever the person's own numbers use.
+        File.Delete(_sTrackMan & "/0.TXT")
+        WithDecimalComma(Sub() ClickLink(frm.lnkGetShot))
+        Assert.Equal(sShot, ReadShotFile)
     End Sub
 
     <Fact>
