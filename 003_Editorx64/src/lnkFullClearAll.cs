@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
+using System.Globalization;
 using System.IO;
 using System.Windows.Forms;
 using pelrito;
@@ -295,7 +296,7 @@ namespace Editor_x64 {
             dValueIn = (dValueIn - dValueOut) / 2d;
             dTimeOut = -dTimeIn;
             dValueOut = -dValueIn;
-            return " handles=\"" + dTimeIn.ToString("0.000000") + " " + dValueIn.ToString("0.000000") + " " + dTimeOut.ToString("0.000000") + " " + dValueOut.ToString("0.000000") + "\"";
+            return " handles=\"" + dTimeIn.ToString("0.000000", CultureInfo.InvariantCulture) + " " + dValueIn.ToString("0.000000", CultureInfo.InvariantCulture) + " " + dTimeOut.ToString("0.000000", CultureInfo.InvariantCulture) + " " + dValueOut.ToString("0.000000", CultureInfo.InvariantCulture) + "\"";
         }
 
         private string BuildFlyCamArray(List<FlightNode> nodes) {
@@ -306,8 +307,8 @@ namespace Editor_x64 {
                 sKeys += "<keys_" + sAxis + ">" + Environment.NewLine;
                 for (int i = 0; i < nodes.Count; i++) {
                     // Type 4 keys carry the handles. The time uses the default double formatting,
-                    // while the value is written with three decimals.
-                    sKeys += "<key time=\"" + nodes[i].dTime + "\" type=\"4\" " + GenHandles(nodes, i, iPart) + ">" + PartValue(nodes[i], iPart).ToString("0.000") + "</key>" + Environment.NewLine;
+                    // while the value is written with three decimals; both with a decimal point.
+                    sKeys += "<key time=\"" + nodes[i].dTime.ToString(CultureInfo.InvariantCulture) + "\" type=\"4\" " + GenHandles(nodes, i, iPart) + ">" + PartValue(nodes[i], iPart).ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine;
                 }
                 sKeys += "</keys_" + sAxis + ">" + Environment.NewLine;
             }
@@ -320,9 +321,9 @@ namespace Editor_x64 {
         /// </summary>
         private static string BuildFixedFocusArray(double x, double y, double z) {
             string sFocus = "";
-            sFocus += "<keys_x>" + Environment.NewLine + "<key time=\"0\" type=\"1\">" + x.ToString("0.000") + "</key>" + Environment.NewLine + "</keys_x>" + Environment.NewLine;
-            sFocus += "<keys_y>" + Environment.NewLine + "<key time=\"0\" type=\"1\">" + y.ToString("0.000") + "</key>" + Environment.NewLine + "</keys_y>" + Environment.NewLine;
-            sFocus += "<keys_z>" + Environment.NewLine + "<key time=\"0\" type=\"1\">" + z.ToString("0.000") + "</key>" + Environment.NewLine + "</keys_z>";
+            sFocus += "<keys_x>" + Environment.NewLine + "<key time=\"0\" type=\"1\">" + x.ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine + "</keys_x>" + Environment.NewLine;
+            sFocus += "<keys_y>" + Environment.NewLine + "<key time=\"0\" type=\"1\">" + y.ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine + "</keys_y>" + Environment.NewLine;
+            sFocus += "<keys_z>" + Environment.NewLine + "<key time=\"0\" type=\"1\">" + z.ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine + "</keys_z>";
             return sFocus;
         }
 
@@ -454,16 +455,16 @@ namespace Editor_x64 {
             pelritoUtils.BrgDistCalc2D(x1, y1, dBearing, dDist * 0.1, ref x, ref y);
             string sFocus = "";
             sFocus += "<keys_x>" + Environment.NewLine;
-            sFocus += "<key time=\"0\" type=\"1\">" + x.ToString("0.000") + "</key>" + Environment.NewLine;
-            sFocus += "<key time=\"1\" type=\"1\">" + xMid.ToString("0.000") + "</key>" + Environment.NewLine;
+            sFocus += "<key time=\"0\" type=\"1\">" + x.ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine;
+            sFocus += "<key time=\"1\" type=\"1\">" + xMid.ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine;
             sFocus += "</keys_x>" + Environment.NewLine;
             sFocus += "<keys_y>" + Environment.NewLine;
-            sFocus += "<key time=\"0\" type=\"1\">" + y.ToString("0.000") + "</key>" + Environment.NewLine;
-            sFocus += "<key time=\"1\" type=\"1\">" + yMid.ToString("0.000") + "</key>" + Environment.NewLine;
+            sFocus += "<key time=\"0\" type=\"1\">" + y.ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine;
+            sFocus += "<key time=\"1\" type=\"1\">" + yMid.ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine;
             sFocus += "</keys_y>" + Environment.NewLine;
             sFocus += "<keys_z>" + Environment.NewLine;
-            sFocus += "<key time=\"0\" type=\"1\">" + z1.ToString("0.000") + "</key>" + Environment.NewLine;
-            sFocus += "<key time=\"1\" type=\"1\">" + zMid.ToString("0.000") + "</key>" + Environment.NewLine;
+            sFocus += "<key time=\"0\" type=\"1\">" + z1.ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine;
+            sFocus += "<key time=\"1\" type=\"1\">" + zMid.ToString("0.000", CultureInfo.InvariantCulture) + "</key>" + Environment.NewLine;
             sFocus += "</keys_z>";
             List<FlightNode> nodes = new List<FlightNode>();
             pelritoUtils.BrgDistCalc2D(x1, y1, dBearing, -dStartBehind, ref x, ref y);
@@ -572,7 +573,7 @@ namespace Editor_x64 {
         private void trackVscale_Scroll(object sender, EventArgs e) {
             // The track runs 0..20, which sends a scale of 0.0..2.0. The default of 10 sends 1.0.
             float fScale = Convert.ToSingle(trackVscale.Value) / 10f;
-            RaisePuttEvent(null, 14, fScale.ToString("0.0"));
+            RaisePuttEvent(null, 14, fScale.ToString("0.0", CultureInfo.InvariantCulture));
         }
 
         /// <summary>
@@ -607,7 +608,7 @@ namespace Editor_x64 {
             if (fPos < 10f) {
                 fSmoothing = fPos / 10f;
             }
-            RaisePuttEvent(null, 15, fSmoothing.ToString("0.00"));
+            RaisePuttEvent(null, 15, fSmoothing.ToString("0.00", CultureInfo.InvariantCulture));
         }
 
         private void chkAimPoint_CheckedChanged(object sender, EventArgs e) {
@@ -667,7 +668,7 @@ namespace Editor_x64 {
                     double xAim = 0d;
                     double yAim = 0d;
                     pelritoUtils.BrgDistCalc2D(xStart, yStart, dBearing, dAimDist, ref xAim, ref yAim);
-                    _sAimPoint = xAim.ToString("0.000") + "," + yAim.ToString("0.000");
+                    _sAimPoint = xAim.ToString("0.000", CultureInfo.InvariantCulture) + "," + yAim.ToString("0.000", CultureInfo.InvariantCulture);
                 }
                 // With 25 points or fewer, the line still uses the previous _sAimPoint.
                 _sAimLine = nodes[0] + "|" + _sAimPoint;
@@ -707,7 +708,7 @@ namespace Editor_x64 {
         /// </summary>
         private void numericPutHeight_ValueChanged(object sender, EventArgs e) {
             string sSettingsFile = _sLiveDataFolder + "\\..\\..\\data\\CourseSettings.TXT";
-            string sHeight = numericPutHeight.Value.ToString();
+            string sHeight = numericPutHeight.Value.ToString(CultureInfo.InvariantCulture);
             pelritoUtils.SetSetting("PUTTWHITELINEHGT", sHeight, sSettingsFile);
             if (chkPutt.Checked) {
                 chkPutt.Enabled = false;
@@ -782,7 +783,7 @@ namespace Editor_x64 {
             // to 1.0.
             double dSpeed = trackbarPuttSpeed.Value / 10d;
             if (dSpeed < 1d) dSpeed = 1d;
-            RaisePuttEvent(null, 12, dSpeed.ToString("0.0"));
+            RaisePuttEvent(null, 12, dSpeed.ToString("0.0", CultureInfo.InvariantCulture));
         }
 
         protected override void Dispose(bool disposing) {

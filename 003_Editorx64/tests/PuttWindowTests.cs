@@ -161,9 +161,12 @@ namespace Editorx64.Tests {
             Control<CheckBox>("chkLabels").Checked = true;
             ClickLink("lnkReset");
             Control<ComboBox>("cboPuttSpeed").SelectedIndex = 2;
-            Scroll("trackbarPuttSpeed", 25);
-            Scroll("trackVscale", 20);
-            Scroll("trackSmoothing", 14);
+            // The viewer reads a decimal point, whatever the person's own numbers use.
+            Ui.WithDecimalComma(() => {
+                Scroll("trackbarPuttSpeed", 25);
+                Scroll("trackVscale", 20);
+                Scroll("trackSmoothing", 14);
+            });
             Control<ComboBox>("cboLibs").SelectedIndex = Control<ComboBox>("cboLibs").Items.IndexOf("Slow");
             Assert.Equal(new[] { "4 OFF", "4 ON", "5 ", "10 ", "6 0,ON", "6 0,OFF", "8 0,ON", "11 ", "12 1.5", "12 2.5", "14 2.0", "15 3.00", "21 Slow" }, Events());
         }
@@ -171,7 +174,8 @@ namespace Editorx64.Tests {
         [Fact]
         public void AimPoint_LiesTowardsPoint25AtTheSlidersShareOfThePutt() {
             Open();
-            ChoosePutt();
+            // The viewer reads a decimal point, whatever the person's own numbers use.
+            Ui.WithDecimalComma(() => ChoosePutt());
             Events();
             ClickLink("lnkAnnomateBoth");
             Assert.Equal(new[] { "17 0.0,0.0,10|4.463,0.000", "16 4.463,0.000" }, Events());
@@ -193,7 +197,7 @@ namespace Editorx64.Tests {
             ChoosePutt();
             Control<CheckBox>("chkPutt").Checked = true;
             Events();
-            Control<NumericUpDown>("numericPutHeight").Value = 0.3m;
+            Ui.WithDecimalComma(() => Control<NumericUpDown>("numericPutHeight").Value = 0.3m);
             Assert.Equal("0.3", pelritoUtils.GetSetting("PUTTWHITELINEHGT", Settings));
             List<string> events = Events();
             Assert.Equal("1 " + PuttDef, events[0]);
@@ -231,11 +235,12 @@ namespace Editorx64.Tests {
                 pelritoUtils.SetSetting("PUTFLYMODE", sMode, Settings);
                 File.Delete(TrackFolder + "DynamicPuttFlight.track");
                 Events();
-                _window.BuildPuttTrack(0, 0, 10, 8.7, 2, 10);
+                Ui.WithDecimalComma(() => _window.BuildPuttTrack(0, 0, 10, 8.7, 2, 10));
                 string sTrack = File.ReadAllText(TrackFolder + "DynamicPuttFlight.track");
                 Assert.StartsWith("<track time=\"10\">", sTrack);
                 Assert.Contains("<key time=\"1\" type=\"4\"", sTrack);
                 Assert.DoesNotContain("{", sTrack);
+                Assert.DoesNotContain(",", sTrack);
                 Assert.Equal(new[] { "3 " + _sCourse + "/data\\..\\RAWDATA\\LiveData\\..\\..\\data\\tracks\\Hole 01\\DynamicPuttFlight.track" }, Events());
             }
             pelritoUtils.SetSetting("PUTFLYMODE", "0", Settings);
