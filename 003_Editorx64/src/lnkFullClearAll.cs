@@ -48,7 +48,7 @@ namespace Editor_x64 {
         private NumericUpDown numericPutHeight;
         private Label label8;
         private LinkLabel linkClearAll;
-        private LinkLabel linkLabel1;
+        private LinkLabel linkClearAllWithProfile;
         private CheckBox chkMoveFlagToPutt;
         private ComboBox cboLibs;
         private TrackBar trackbarPuttSpeed;
@@ -227,7 +227,7 @@ namespace Editor_x64 {
                     }
                 }
                 // With bRemovePuttLine, the points go out as function 1 and chkPutt is unchecked,
-                // which stops the animation through lblArcs_CheckedChanged. Otherwise they go out
+                // which stops the animation through chkPutt_CheckedChanged. Otherwise they go out
                 // as function 31 and the animation state is left alone.
                 if (bRemovePuttLine) {
                     RaisePuttEvent(null, 1, sPoints);
@@ -241,7 +241,7 @@ namespace Editor_x64 {
             PreparePutt(true);
         }
 
-        private void lblArcs_CheckedChanged(object sender, EventArgs e) {
+        private void chkPutt_CheckedChanged(object sender, EventArgs e) {
             // chkPutt is disabled while numericPutHeight_ValueChanged re-checks it, so that
             // re-check sends nothing from here.
             if (!chkPutt.Enabled) return;
@@ -572,7 +572,7 @@ namespace Editor_x64 {
 
         private void trackVscale_Scroll(object sender, EventArgs e) {
             // The track runs 0..20, which sends a scale of 0.0..2.0. The default of 10 sends 1.0.
-            float fScale = Convert.ToSingle(trackVscale.Value) / 10f;
+            float fScale = trackVscale.Value / 10f;
             RaisePuttEvent(null, 14, fScale.ToString("0.0", CultureInfo.InvariantCulture));
         }
 
@@ -600,7 +600,7 @@ namespace Editor_x64 {
         private void trackSmoothing_Scroll(object sender, EventArgs e) {
             // Slider 0..20 maps piecewise. Below 10 it gives pos/10 (0 to 0.9), at 10 it gives 1,
             // and above 10 it gives 1 + (pos-10)/2, up to 6 at 20.
-            float fPos = Convert.ToSingle(trackSmoothing.Value);
+            float fPos = trackSmoothing.Value;
             float fSmoothing = 1f;
             if (fPos > 10f) {
                 fSmoothing = 1f + (fPos - 10f) / 2f;
@@ -663,7 +663,7 @@ namespace Editor_x64 {
                     double dPuttLength = (float)pelritoUtils.GetDist(xStart, yStart, xEnd, yEnd);
                     // The slider is a percentage of the straight start-to-end length. For example,
                     // 50 on an 8-unit putt puts the aim point 4 units from the ball.
-                    double dAimDist = Convert.ToDouble(trackBarAimPointDist.Value) / 100d * dPuttLength;
+                    double dAimDist = trackBarAimPointDist.Value / 100d * dPuttLength;
                     double dBearing = pelritoUtils.GetBearing(xStart, yStart, xDirection, yDirection);
                     double xAim = 0d;
                     double yAim = 0d;
@@ -755,7 +755,7 @@ namespace Editor_x64 {
             ClearAll(false);
         }
 
-        private void linkLabel1_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
+        private void linkClearAllWithProfile_LinkClicked(object sender, LinkLabelLinkClickedEventArgs e) {
             ClearAll(true);
         }
 
@@ -778,7 +778,7 @@ namespace Editor_x64 {
             if (cboLibs.Enabled) RaisePuttEvent(sender, 21, cboLibs.Text);
         }
 
-        private void trackBar1_Scroll(object sender, EventArgs e) {
+        private void trackbarPuttSpeed_Scroll(object sender, EventArgs e) {
             // The track runs 10..50, which sends a speed of 1.0..5.0. Values below 1.0 are raised
             // to 1.0.
             double dSpeed = trackbarPuttSpeed.Value / 10d;
@@ -830,7 +830,7 @@ namespace Editor_x64 {
             this.trackBarAimPointDist = new TrackBar();
             this.chkAimPoint = new CheckBox();
             this.linkClearAll = new LinkLabel();
-            this.linkLabel1 = new LinkLabel();
+            this.linkClearAllWithProfile = new LinkLabel();
             this.trackbarPuttSpeed = new TrackBar();
             ((ISupportInitialize)this.numFlightTime).BeginInit();
             this.groupBox1.SuspendLayout();
@@ -916,7 +916,7 @@ namespace Editor_x64 {
             this.chkPutt.TabIndex = 11;
             this.chkPutt.Text = "Animate Putt";
             this.chkPutt.UseVisualStyleBackColor = true;
-            this.chkPutt.CheckedChanged += new EventHandler(this.lblArcs_CheckedChanged);
+            this.chkPutt.CheckedChanged += new EventHandler(this.chkPutt_CheckedChanged);
             // 
             // chkProfile
             // 
@@ -1309,18 +1309,18 @@ namespace Editor_x64 {
             this.linkClearAll.Text = "Clear All";
             this.linkClearAll.LinkClicked += new LinkLabelLinkClickedEventHandler(this.linkClearAll_LinkClicked);
             // 
-            // linkLabel1
+            // linkClearAllWithProfile
             // 
-            this.linkLabel1.Anchor = AnchorStyles.Top | AnchorStyles.Right;
-            this.linkLabel1.AutoSize = true;
-            this.linkLabel1.LinkColor = Color.FromArgb(222, 222, 222);
-            this.linkLabel1.Location = new Point(90, 451);
-            this.linkLabel1.Name = "linkLabel1";
-            this.linkLabel1.Size = new Size(89, 13);
-            this.linkLabel1.TabIndex = 43;
-            this.linkLabel1.TabStop = true;
-            this.linkLabel1.Text = "Clear All (+Profile)";
-            this.linkLabel1.LinkClicked += new LinkLabelLinkClickedEventHandler(this.linkLabel1_LinkClicked);
+            this.linkClearAllWithProfile.Anchor = AnchorStyles.Top | AnchorStyles.Right;
+            this.linkClearAllWithProfile.AutoSize = true;
+            this.linkClearAllWithProfile.LinkColor = Color.FromArgb(222, 222, 222);
+            this.linkClearAllWithProfile.Location = new Point(90, 451);
+            this.linkClearAllWithProfile.Name = "linkClearAllWithProfile";
+            this.linkClearAllWithProfile.Size = new Size(89, 13);
+            this.linkClearAllWithProfile.TabIndex = 43;
+            this.linkClearAllWithProfile.TabStop = true;
+            this.linkClearAllWithProfile.Text = "Clear All (+Profile)";
+            this.linkClearAllWithProfile.LinkClicked += new LinkLabelLinkClickedEventHandler(this.linkClearAllWithProfile_LinkClicked);
             // 
             // trackbarPuttSpeed
             // 
@@ -1335,7 +1335,7 @@ namespace Editor_x64 {
             this.trackbarPuttSpeed.TickFrequency = 10;
             this.trackbarPuttSpeed.TickStyle = TickStyle.None;
             this.trackbarPuttSpeed.Value = 10;
-            this.trackbarPuttSpeed.Scroll += new EventHandler(this.trackBar1_Scroll);
+            this.trackbarPuttSpeed.Scroll += new EventHandler(this.trackbarPuttSpeed_Scroll);
             // 
             // lnkFullClearAll
             // 
@@ -1343,7 +1343,7 @@ namespace Editor_x64 {
             this.AutoScaleMode = AutoScaleMode.Font;
             this.BackColor = Color.FromArgb(64, 64, 64);
             this.ClientSize = new Size(410, 475);
-            this.Controls.Add(this.linkLabel1);
+            this.Controls.Add(this.linkClearAllWithProfile);
             this.Controls.Add(this.linkClearAll);
             this.Controls.Add(this.groupBox4);
             this.Controls.Add(this.groupBox3);
@@ -1386,9 +1386,9 @@ namespace Editor_x64 {
             public double dTime;
             public pelritoUtils.dPT3d dPt;
 
-            public FlightNode(double d, pelritoUtils.dPT3d Pt) {
-                dTime = d;
-                dPt = Pt;
+            public FlightNode(double dTime, pelritoUtils.dPT3d dPt) {
+                this.dTime = dTime;
+                this.dPt = dPt;
             }
         }
     }

@@ -213,7 +213,7 @@ namespace Editorx64.Tests {
             Events();
             ClickLink("linkClearAll");
             Assert.Equal(new[] { "19 ", "2 OFF", "11 " }, Events());
-            ClickLink("linkLabel1");
+            ClickLink("linkClearAllWithProfile");
             Assert.Equal(new[] { "4 OFF", "19 " }, Events());
         }
 
