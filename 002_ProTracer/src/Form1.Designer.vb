@@ -27,7 +27,7 @@ Partial Class Form1
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.txtAppType = New System.Windows.Forms.TextBox()
-        Me.LinkLabel1 = New System.Windows.Forms.LinkLabel()
+        Me.lnkGetBays = New System.Windows.Forms.LinkLabel()
         Me.txtResponse = New System.Windows.Forms.TextBox()
         Me.cboBays = New System.Windows.Forms.ComboBox()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -82,15 +82,15 @@ Partial Class Form1
         Me.txtAppType.Size = New System.Drawing.Size(200, 20)
         Me.txtAppType.TabIndex = 2
         '
-        'LinkLabel1
+        'lnkGetBays
         '
-        Me.LinkLabel1.AutoSize = True
-        Me.LinkLabel1.Location = New System.Drawing.Point(337, 90)
-        Me.LinkLabel1.Name = "LinkLabel1"
-        Me.LinkLabel1.Size = New System.Drawing.Size(50, 13)
-        Me.LinkLabel1.TabIndex = 4
-        Me.LinkLabel1.TabStop = True
-        Me.LinkLabel1.Text = "Get Bays"
+        Me.lnkGetBays.AutoSize = True
+        Me.lnkGetBays.Location = New System.Drawing.Point(337, 90)
+        Me.lnkGetBays.Name = "lnkGetBays"
+        Me.lnkGetBays.Size = New System.Drawing.Size(50, 13)
+        Me.lnkGetBays.TabIndex = 4
+        Me.lnkGetBays.TabStop = True
+        Me.lnkGetBays.Text = "Get Bays"
         '
         'txtResponse
         '
@@ -286,7 +286,7 @@ Partial Class Form1
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.cboBays)
         Me.Controls.Add(Me.txtResponse)
-        Me.Controls.Add(Me.LinkLabel1)
+        Me.Controls.Add(Me.lnkGetBays)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.txtAppType)
         Me.Controls.Add(Me.Label1)
@@ -302,7 +302,7 @@ Partial Class Form1
     Friend WithEvents Label1 As Label
     Friend WithEvents Label2 As Label
     Friend WithEvents txtAppType As TextBox
-    Friend WithEvents LinkLabel1 As LinkLabel
+    Friend WithEvents lnkGetBays As LinkLabel
     Friend WithEvents txtResponse As TextBox
     Friend WithEvents cboBays As ComboBox
     Friend WithEvents Label3 As Label

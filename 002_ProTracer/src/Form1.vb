@@ -71,7 +71,7 @@ Public Class Form1
             If sBayName = "" Or sBayID = "" Then Continue For
             sBayName = sBayName.Replace(Chr(34), "")
 
-            ' PollForNewShot and RequestShot read the id as field 1 after "|", so a name
+            ' PollForNewShot reads the id as field 1 after "|", so a name
             ' containing "|" would shift the id.
             cboBays.Items.Add(sBayName & " | " & sBayID)
         Next
@@ -113,7 +113,7 @@ Public Class Form1
 
     End Function
 
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+    Private Sub lnkGetBays_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkGetBays.LinkClicked
         Dim sRequest As String = ""
         Dim sResponse As String = ""
 
@@ -210,10 +210,10 @@ Public Class Form1
         Dim sX As String
         Dim sZ As String
         Dim dZ As Double
-        Dim dDist As Double
+        Dim dY As Double
         Dim sResults As String = ""
         Dim sLine As String
-        Dim dBrg As Double = 0
+        Dim dX As Double = 0
         Dim dFlightDist As Double = 0
         Dim dYToTee As Double = 0
         Dim dXToTee As Double = 0
@@ -231,15 +231,15 @@ Public Class Form1
             dXToTee = ToDouble(sX)
             dYToTee = ToDouble(sY) * -1 '  Protracer -ve value is left of centerline i.e +ve for trackman
             dFlightDist = ToDouble(sZ)
-            dBrg = 0 'init timer output variables
-            dDist = 0 'init timer output variables
+            dX = 0 'init timer output variables
+            dY = 0 'init timer output variables
             dZ = 0
 
             ' The first call starts at the hole X,Y and works along the tee bearing using the z
             ' value. The second call takes the first call's outputs in place of the hole X,Y and
             ' works at right angles to the bearing using the x value.
-            BrgDistCalc2D(ptHole.X, ptHole.Y, dTee_Brg, dFlightDist, dBrg, dDist)
-            BrgDistCalc2D(dBrg, dDist, dTee_Brg + (Math.PI / 2), dXToTee, dBrg, dDist)
+            BrgDistCalc2D(ptHole.X, ptHole.Y, dTee_Brg, dFlightDist, dX, dY)
+            BrgDistCalc2D(dX, dY, dTee_Brg + (Math.PI / 2), dXToTee, dX, dY)
 
             ' The y value is negated above and added to the hole height, so it ends up in the
             ' height column.
@@ -248,8 +248,8 @@ Public Class Form1
             ' Each point becomes "n,t,X,Y,Z|" with three decimals and a decimal point, all on one
             ' line. The file is written once, after the loop.
             sLine = nNdx.ToString & "," & sTime & "," '#,t,x,y,z & bar delimited
-            sLine = sLine & dBrg.ToString("0.000", CultureInfo.InvariantCulture) & "," '#,t,x,y,z & bar delimited
-            sLine = sLine & dDist.ToString("0.000", CultureInfo.InvariantCulture) & "," '#,t,x,y,z & bar delimited
+            sLine = sLine & dX.ToString("0.000", CultureInfo.InvariantCulture) & "," '#,t,x,y,z & bar delimited
+            sLine = sLine & dY.ToString("0.000", CultureInfo.InvariantCulture) & "," '#,t,x,y,z & bar delimited
             sLine = sLine & dZ.ToString("0.000", CultureInfo.InvariantCulture) & "|" '#,t,x,y,z & bar delimited
 
             sResults = sResults & sLine
@@ -261,12 +261,8 @@ Public Class Form1
     End Sub
 
     Private Sub RequestShot(sShotID As String)
-        Dim nBayID As String
         Dim sRequest As String
         Dim sResponse As String
-
-        nBayID = getCSVField(1, cboBays.Text, "|").Trim
-
 
         sRequest = txtURL.Text & "/shot?app_type=" & txtAppType.Text
         sRequest = sRequest & "&device_id=" & txtDevID.Text

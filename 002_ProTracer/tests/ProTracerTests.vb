@@ -66,7 +66,7 @@ Public Class ProTracerTests
     <Fact>
     Public Sub GetBays_ListsEachBayAndItsRevision()
         Dim frm = Start()
-        ClickLink(frm.LinkLabel1)
+        ClickLink(frm.lnkGetBays)
         Assert.Equal({"Bay 1 | 7", "Bay 2 | 8"}, frm.cboBays.Items.Cast(Of String))
         Assert.Equal("5", frm.txtBayRev.Text)
         Assert.Contains("""name"":""Bay 2""", frm.txtResponse.Text)
@@ -82,7 +82,7 @@ Public Class ProTracerTests
     <Fact>
     Public Sub PollShots_SendsTheBayAndRevisions_AndTakesTheLastFinalShot()
         Dim frm = Start()
-        ClickLink(frm.LinkLabel1)
+        ClickLink(frm.lnkGetBays)
         ClickLink(frm.lnkGetTargets)
         frm.cboBays.SelectedIndex = 1
         ClickLink(frm.lnkPoll)
@@ -146,10 +146,10 @@ Public Class ProTracerTests
     <Fact>
     Public Sub AServerThatDoesNotAnswer_ShowsTheErrorAndChangesNothing()
         Dim frm = Start()
-        ClickLink(frm.LinkLabel1)
+        ClickLink(frm.lnkGetBays)
         ClickLink(frm.lnkPoll)
         _server.Stop()
-        ClickLink(frm.LinkLabel1)
+        ClickLink(frm.lnkGetBays)
         ClickLink(frm.lnkPoll)
         Assert.Contains("WebClientErr:", frm.txtResponse.Text)
         Assert.Equal(2, frm.cboBays.Items.Count)
