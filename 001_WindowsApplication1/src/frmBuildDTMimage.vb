@@ -29,15 +29,11 @@ Public Class frmBuildDTMimage
 
         Dim binReader As New System.IO.BinaryReader(fs)
         Dim binWriter As New System.IO.BinaryWriter(fs)
-        Dim iLen As Long
-        iLen = binReader.BaseStream.Length
 
         Dim fZrange As Double
         fZrange = dMaxZ - dMinZ
         ' Flat data has no range, and every height is then written as 0.
         If fZrange = 0 Then fZrange = 1
-        Dim fCount As Integer
-        fCount = iSizeX * iSizeY
 
         ' Each start offset belongs to the matching ElevationTemplate file. A size pair not listed
         ' here leaves the position at 0.
@@ -70,7 +66,7 @@ Public Class frmBuildDTMimage
                 z = sHgtMatrix(ix, iy)
                 ' Heights are normalised to 0..1 over the loaded range: minZ 100, maxZ 300 and z
                 ' 250 give 0.75.
-                z = CSng(((z) - dMinZ) / fZrange)
+                z = CSng((z - dMinZ) / fZrange)
                 If z < 0 Then z = 0
                 If z > 1 Then z = 1
                 binWriter.Write(z)
@@ -97,7 +93,7 @@ Public Class frmBuildDTMimage
         ' A nonzero value is read as True and reverses the row order of the vertex and texture
         ' loops.
         Dim iFlipY As Integer = 0
-        Dim iCellWidth As Double = 64
+        Dim dCellWidth As Double = 64
         If iFlipY Then
             iLenY = iEndY
             iEndY = 0
@@ -116,8 +112,8 @@ Public Class frmBuildDTMimage
                 ' Heights are stored relative to ORIGINZ. For example, z 150 with an origin of 100
                 ' is written as 50.
                 z = CSng(sHgtMatrix(ix, iy) - fY)
-                fNoX = ix * iCellWidth
-                fNoY = iRows * iCellWidth
+                fNoX = ix * dCellWidth
+                fNoY = iRows * dCellWidth
                 sLine = "v  " & fNoX.ToString("0.000", CultureInfo.InvariantCulture) & " " & fNoY.ToString("0.000", CultureInfo.InvariantCulture) & " " & z.ToString("0.000", CultureInfo.InvariantCulture)
                 sVertices = sVertices & sLine & System.Environment.NewLine
                 iVertices = iVertices + 1
@@ -313,8 +309,6 @@ Public Class frmBuildDTMimage
         Me.dMinY = 9999999
 
         Dim fCellSize As Double
-        fCellSize = 0
-
         fCellSize = 63.6
         'scan for extents
 
@@ -360,14 +354,6 @@ Public Class frmBuildDTMimage
 
         Loop
         srLines.Close()
-
-        For j As Integer = 0 To iSize - 1
-            Dim sLine As String
-            sLine = ""
-            For k As Integer = 0 To iSize - 1
-                sLine = sLine & sHgtMatrix(j, k).ToString("000") & " "
-            Next
-        Next
 
         ' The suffix keeps each tile's keys apart, for example OriginX_SRTM1x2.
         WriteExtentsSummary(sSettingsFile, iSize, iSize, "_" & System.IO.Path.GetFileNameWithoutExtension(sXYZ))
@@ -536,7 +522,6 @@ Public Class frmBuildDTMimage
         Dim fOriginY As Double = pelritoUtils.ToDouble(pelritoUtils.GetSetting("ORIGINY", sCourseSettings, -1))
         Dim fExtentX As Double = pelritoUtils.ToDouble(pelritoUtils.GetSetting("EXTENTX", sCourseSettings, -1))
         Dim fExtentY As Double = pelritoUtils.ToDouble(pelritoUtils.GetSetting("EXTENTY", sCourseSettings, -1))
-        Dim fOriginZ As Double = pelritoUtils.ToDouble(pelritoUtils.GetSetting("ORIGINZ", sCourseSettings, -1))
 
         ProgressBar.Maximum = CInt(pelritoUtils.GetFileLength(sXYZ))
 
@@ -662,15 +647,12 @@ Public Class frmBuildDTMimage
         Dim sr2 As New System.IO.StreamReader(sXYZ)
         Dim iy As Integer = 0
         Dim ix As Integer = 0
-        Dim iStart As Integer = 0
 
         Dim iSize As Integer
         iSize = 32
         Dim iSections As Integer
         iSections = 5
 
-        Dim iLen As Integer = 0
-        iLen = Convert.ToInt32(2.9)
         Do
             Dim sLine As String
             sLine = sr2.ReadLine
@@ -707,7 +689,6 @@ Public Class frmBuildDTMimage
                     Next
                 End If
             Next
-            iStart = iStart + 1
         Loop
 
 

@@ -12,12 +12,9 @@ Public Class frmCreateDDS
     End Sub
 
     Private Sub LoadAerial(ByVal x As Integer, ByVal y As Integer)
-        Dim sCourseInfoFile As String
         Dim sOutputFolder As String
         Dim sAerialImageFile As String
         Dim sCourseGrainImageFile As String
-
-        sCourseInfoFile = _sCourseRootPath & "\data\CourseSettings.TXT"
 
         sOutputFolder = _sCourseRootPath & "\data\Tiles"
         System.IO.Directory.CreateDirectory(sOutputFolder)
@@ -40,11 +37,6 @@ Public Class frmCreateDDS
         ' the flipped image. The SRTM path does not flip.
         imgAerial.flipY()
         imgAerial.convertToFormat(2)
-
-        Dim iHeight As Integer
-        Dim iWidth As Integer
-        iHeight = imgAerial.getHeight(0)
-        iWidth = imgAerial.getWidth(0)
 
         SetProgressMessage("Resizing Image")
         Dim iTileSize As Integer = 1024
@@ -96,11 +88,8 @@ Public Class frmCreateDDS
 #Region "SRTM"
 
     Private Sub LoadSRTMAerial(ByVal x As Integer, ByVal y As Integer)
-        Dim sCourseInfoFile As String
         Dim sOutputFolder As String
         Dim sSRTMAerialImageFile As String
-
-        sCourseInfoFile = _sCourseRootPath & "\data\CourseSettings.TXT"
 
         sOutputFolder = _sCourseRootPath & "\data\SRTM_Tiles"
         System.IO.Directory.CreateDirectory(sOutputFolder)
@@ -119,11 +108,6 @@ Public Class frmCreateDDS
 
         Dim iAerialTileSize As Integer = 512
         imgAerial.resize(iAerialTileSize * x, iAerialTileSize * y, 1)
-
-        Dim iHeight As Integer
-        Dim iWidth As Integer
-        iHeight = imgAerial.getHeight(0)
-        iWidth = imgAerial.getWidth(0)
 
         Dim iImageTileHeight As Integer = imgAerial.getHeight(0) / y
         Dim iImageTileWidth As Integer = imgAerial.getWidth(0) / x
