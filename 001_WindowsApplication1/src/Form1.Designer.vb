@@ -55,7 +55,7 @@ Partial Class Form1
         Me.cboResolution = New System.Windows.Forms.ComboBox
         Me.lnkBuildPSD = New System.Windows.Forms.LinkLabel
         Me.Label2 = New System.Windows.Forms.Label
-        Me.chkPSDlocated = New System.Windows.Forms.Label
+        Me.lblPSDlocated = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
         Me.lblDTMlocated = New System.Windows.Forms.Label
         Me.lblTERlocated = New System.Windows.Forms.Label
@@ -377,7 +377,7 @@ Partial Class Form1
         Me.GroupBox1.Controls.Add(Me.cboResolution)
         Me.GroupBox1.Controls.Add(Me.lnkBuildPSD)
         Me.GroupBox1.Controls.Add(Me.Label2)
-        Me.GroupBox1.Controls.Add(Me.chkPSDlocated)
+        Me.GroupBox1.Controls.Add(Me.lblPSDlocated)
         Me.GroupBox1.Controls.Add(Me.Label4)
         Me.GroupBox1.Controls.Add(Me.lblDTMlocated)
         Me.GroupBox1.Controls.Add(Me.lblTERlocated)
@@ -429,17 +429,17 @@ Partial Class Form1
         Me.Label2.TabIndex = 5
         Me.Label2.Text = "Raw DTM located (XYZ)"
         '
-        'chkPSDlocated
+        'lblPSDlocated
         '
-        Me.chkPSDlocated.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.chkPSDlocated.AutoSize = True
-        Me.chkPSDlocated.Font = New System.Drawing.Font("Wingdings", 20.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
-        Me.chkPSDlocated.ForeColor = System.Drawing.Color.DarkOrange
-        Me.chkPSDlocated.Location = New System.Drawing.Point(198, 46)
-        Me.chkPSDlocated.Name = "chkPSDlocated"
-        Me.chkPSDlocated.Size = New System.Drawing.Size(34, 30)
-        Me.chkPSDlocated.TabIndex = 8
-        Me.chkPSDlocated.Text = ChrW(&HF0FC)
+        Me.lblPSDlocated.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblPSDlocated.AutoSize = True
+        Me.lblPSDlocated.Font = New System.Drawing.Font("Wingdings", 20.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(2, Byte))
+        Me.lblPSDlocated.ForeColor = System.Drawing.Color.DarkOrange
+        Me.lblPSDlocated.Location = New System.Drawing.Point(198, 46)
+        Me.lblPSDlocated.Name = "lblPSDlocated"
+        Me.lblPSDlocated.Size = New System.Drawing.Size(34, 30)
+        Me.lblPSDlocated.TabIndex = 8
+        Me.lblPSDlocated.Text = ChrW(&HF0FC)
         '
         'Label4
         '
@@ -565,7 +565,7 @@ Partial Class Form1
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents lblDTMlocated As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents chkPSDlocated As System.Windows.Forms.Label
+    Friend WithEvents lblPSDlocated As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents lblTERlocated As System.Windows.Forms.Label
     Friend WithEvents TimerResize As System.Windows.Forms.Timer

@@ -73,9 +73,9 @@ Public Class Form1
         End If
 
         If File.Exists(GetCourseDataFileName("PSD")) Then
-            chkPSDlocated.Text = KMTTICK
+            lblPSDlocated.Text = KMTTICK
         Else
-            chkPSDlocated.Text = KMTCROSS
+            lblPSDlocated.Text = KMTCROSS
         End If
 
         If File.Exists(GetCourseDataFileName("TER")) Then
@@ -412,7 +412,6 @@ Public Class Form1
     End Sub
 
     Private Sub CreateTerrainModels()
-        Dim sSettingsFile = GetCourseDataFileName("CourseSettings.TXT")
         Dim oForm As frmBuildDTMimage
         Dim sPartialsFolder As String
         Dim sXYZ As String
@@ -439,7 +438,6 @@ Public Class Form1
     End Sub
 
     Private Sub btnLaunch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLaunch.Click
-        Dim sSettingsFile = GetCourseDataFileName("CourseSettings.TXT")
         SaveOptions()
 
 
@@ -568,7 +566,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Label6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblJPGlocated.Click
+    Private Sub lblJPGlocated_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblJPGlocated.Click
         MessageBox.Show(GetCourseDataFileName("JPG"))
     End Sub
 

@@ -104,7 +104,7 @@ Public Class CourseBuilderTests
     Public Sub Refresh_ShowsCrossesAndZerosForANewCourse_ThenTicksAndCounts()
         MakeCourse("Green")
         Dim frm = Start("Green")
-        Dim ticks = {frm.lblDTMlocated, frm.chkPSDlocated, frm.lblTERlocated, frm.lblJPGlocated, frm.lblSRTMDTMlocated, frm.lblSRTMJPGlocated}
+        Dim ticks = {frm.lblDTMlocated, frm.lblPSDlocated, frm.lblTERlocated, frm.lblJPGlocated, frm.lblSRTMDTMlocated, frm.lblSRTMJPGlocated}
         Dim counts = {frm.lblCarvedXYZCount, frm.lblSRTMObjCount, frm.lblSRTMmeshCount, frm.lblDDSCount, frm.lblSRTMDDScount}
         Dim sCross As String = ChrW(&HF0FB)
         Assert.All(ticks, Sub(l) Assert.Equal(sCross, l.Text))
@@ -167,7 +167,7 @@ Public Class CourseBuilderTests
             Assert.Equal(512 / 768, reader.ReadSingle, 5)
         End Using
 
-        Assert.Equal(ChrW(&HF0FC), frm.chkPSDlocated.Text)
+        Assert.Equal(ChrW(&HF0FC), frm.lblPSDlocated.Text)
         Using psd As New MagickImage(CourseFile("RAWDATA/Elevation/Green.PSD"))
             Assert.Equal(257UI, psd.Width)
         End Using
